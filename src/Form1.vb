@@ -138,6 +138,8 @@ Public Class Form1
                         JK_Reduktor_Pamieci.JK_Redukuj_Pamiec()
                         Application.DoEvents()
                     Next
+                    ' The list is cleared only when every row was saved; otherwise it stays for another try.
+                    DGV_Dok.Rows.Clear()
                     TSL_Status_Ustaw_Ikone(My.Resources.Resources.META_ZIELONA_16x16, False, False)
                 Catch ex As Exception
                     TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, False, False)
@@ -158,10 +160,6 @@ Public Class Form1
             ' The status window stays open only when warnings or errors were logged.
             If Form_Status_Ostrzezen = 0 And Form_Status_Bledow = 0 Then Form_Status_Zamknij_Okno()
         End If
-
-        ' The list is cleared in every case, including demo mode, a failed login and a row that
-        ' threw. Rows not saved must be scanned again.
-        DGV_Dok.Rows.Clear()
 
         TextBox_Szukaj.SelectAll()
         TextBox_Szukaj.Focus()

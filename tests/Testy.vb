@@ -190,9 +190,8 @@ Public Class Testy
                 Ustaw_Firme("Firma")
             End Try
             _Czy_Wersja_Demo = True
-            Skanuj(Forma, "FA/1/2026")
             Forma.Button_Zapisz.PerformClick()
-            Assert.AreEqual(0, Forma.DGV_Dok.Rows.Count)
+            Assert.AreEqual("FA/1/2026", Forma.DGV_Dok.Rows(0).Cells("DGV_Dokument").Value)
             Assert.AreEqual(0, Sql("select count(*) from cdn.atrybuty"))
         End Using
     End Sub
