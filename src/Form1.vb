@@ -12,9 +12,9 @@ Public Class Form1
         InitializeComponent()
 
         ' Dodaj wszelkie dodatkowe instrukcje inicjowania po wywołaniu metody InitializeComponent().
-        JK_Module1.MyApp_Par_Dodatkowe.AddNew("Kod atrybutu zawierającego nazwę operatora", "1")
         ' These register parameters with their defaults. The values are read back by name in
         ' Form1_Load, so the names must match exactly.
+        JK_Module1.MyApp_Par_Dodatkowe.AddNew("Kod atrybutu zawierającego nazwę operatora", "1")
         JK_Module1.MyApp_Par_Dodatkowe.AddNew("Kod atrybutu zawierającego datę wywozu", "2")
         JK_Module1.MyApp_Par_Dodatkowe.AddNew("Czy logowanie w formie kafelek", "Tak", "", JK_Struktury.MyApp_Par_Dodatkowe_Class.Par_Dodatkowy.MyApp_Par_Dodatkowe_Enum_Typ_Elementow.ComboBox, {"Tak", "Nie"})
         JK_Module1.MyApp_Par_Dodatkowe.AddNew("Pomijaj tekst w zeskanownym kodzie", "Numer dokumentu:")
